@@ -23,10 +23,10 @@ Partial Class Form1
         Me.PropertyGrid1 = New System.Windows.Forms.PropertyGrid()
         Me.ActionsDataSet = New norbetra.Properties.TestHarnessVB.ActionsDataSet()
         Me.ActionsBindingSource = New System.Windows.Forms.BindingSource(Me.components)
-        Me.ActionsDataGridView = New System.Windows.Forms.DataGridView()
+        Me.ActionsDataGrid = New System.Windows.Forms.DataGrid()
         CType(Me.ActionsDataSet, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ActionsBindingSource, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.ActionsDataGridView, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.ActionsDataGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'PropertyGrid1
@@ -46,32 +46,32 @@ Partial Class Form1
         Me.ActionsBindingSource.DataMember = "Actions"
         Me.ActionsBindingSource.DataSource = Me.ActionsDataSet
         '
-        'ActionsDataGridView
+        'ActionsDataGrid
         '
-        Me.ActionsDataGridView.DataSource = Me.ActionsBindingSource
-        Me.ActionsDataGridView.Location = New System.Drawing.Point(12, 224)
-        Me.ActionsDataGridView.Name = "ActionsDataGridView"
-        Me.ActionsDataGridView.Size = New System.Drawing.Size(560, 200)
-        Me.ActionsDataGridView.TabIndex = 1
+        Me.ActionsDataGrid.DataSource = Me.ActionsBindingSource
+        Me.ActionsDataGrid.Location = New System.Drawing.Point(12, 224)
+        Me.ActionsDataGrid.Name = "ActionsDataGrid"
+        Me.ActionsDataGrid.Size = New System.Drawing.Size(560, 200)
+        Me.ActionsDataGrid.TabIndex = 1
         '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(584, 436)
-        Me.Controls.Add(Me.ActionsDataGridView)
+        Me.Controls.Add(Me.ActionsDataGrid)
         Me.Controls.Add(Me.PropertyGrid1)
         Me.Name = "Form1"
         Me.Text = "norbetra.Properties Test Harness"
         CType(Me.ActionsDataSet, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ActionsBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.ActionsDataGridView, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.ActionsDataGrid, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents PropertyGrid1 As System.Windows.Forms.PropertyGrid
     Friend WithEvents ActionsDataSet As norbetra.Properties.TestHarnessVB.ActionsDataSet
     Friend WithEvents ActionsBindingSource As System.Windows.Forms.BindingSource
-    Friend WithEvents ActionsDataGridView As System.Windows.Forms.DataGridView
+    Friend WithEvents ActionsDataGrid As System.Windows.Forms.DataGrid
 
 End Class
