@@ -25,7 +25,7 @@ namespace norbetra.Properties {
 		public void assignSettings( ApplicationSettingsBase vc_settings ) {
 			foreach( SettingsProperty wo_property in vc_settings.Properties ) {
 				string vs_key = wo_property.Name;
-				if( keyExists( vs_key ) ) vc_settings[ vs_key ] = _getRowValue( vs_key );
+				if( keyExists( vs_key ) ) vc_settings[ vs_key ] = System.ComponentModel.TypeDescriptor.GetConverter( wo_property.PropertyType ).ConvertFromString( _getRowValue( vs_key ).ToString() );
 			}
 		}
 
@@ -53,7 +53,7 @@ namespace norbetra.Properties {
 
 		public string readString( string vs_key ) {
 			try { return Convert.ToString( _getRowValue( vs_key ) ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				// _throwException always throws, so the return below never runs; it only satisfies
 				// the compiler.
 				_throwException( ioe_exception.Message, vs_key, DataTypes.STRING );
@@ -63,7 +63,7 @@ namespace norbetra.Properties {
 
 		public bool readBoolean( string vs_key ) {
 			try { return Convert.ToBoolean( _getRowValue( vs_key ) ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				_throwException( ioe_exception.Message, vs_key, DataTypes.BOOLEAN );
 				return false;
 			}
@@ -71,7 +71,7 @@ namespace norbetra.Properties {
 
 		public DateTime readDateTime( string vs_key ) {
 			try { return Convert.ToDateTime( _getRowValue( vs_key ) ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				_throwException( ioe_exception.Message, vs_key, DataTypes.DATETIME );
 				return DateTime.Now;
 			}
@@ -79,7 +79,7 @@ namespace norbetra.Properties {
 
 		public decimal readDecimal( string vs_key ) {
 			try { return Convert.ToDecimal( _getRowValue( vs_key ) ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				_throwException( ioe_exception.Message, vs_key, DataTypes.DECIMAL );
 				return -1;
 			}
@@ -87,7 +87,7 @@ namespace norbetra.Properties {
 
 		public double readDouble( string vs_key ) {
 			try { return Convert.ToDouble( _getRowValue( vs_key ) ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				_throwException( ioe_exception.Message, vs_key, DataTypes.DOUBLE );
 				return -1;
 			}
@@ -95,7 +95,7 @@ namespace norbetra.Properties {
 
 		public Int16 readInt16( string vs_key ) {
 			try { return Convert.ToInt16( _getRowValue( vs_key ) ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				_throwException( ioe_exception.Message, vs_key, DataTypes.INT16 );
 				return -1;
 			}
@@ -103,7 +103,7 @@ namespace norbetra.Properties {
 
 		public Int32 readInt32( string vs_key ) {
 			try { return Convert.ToInt32( _getRowValue( vs_key ) ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				_throwException( ioe_exception.Message, vs_key, DataTypes.INT32 );
 				return -1;
 			}
@@ -111,7 +111,7 @@ namespace norbetra.Properties {
 
 		public Int64 readInt64( string vs_key ) {
 			try { return Convert.ToInt64( _getRowValue( vs_key ) ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				_throwException( ioe_exception.Message, vs_key, DataTypes.INT64 );
 				return -1;
 			}
@@ -121,7 +121,7 @@ namespace norbetra.Properties {
 			// Text goes through the Color type converter, so named colours and numeric forms it
 			// accepts both work.
 			try { return (Color)System.ComponentModel.TypeDescriptor.GetConverter( typeof( Color ) ).ConvertFromString( _getRowValue( vs_key ).ToString() ); }
-			catch( Exception ioe_exception ) {
+			catch( Exception ioe_exception ) when( !( ioe_exception is RuntimeSettingsException ) ) {
 				_throwException( ioe_exception.Message, vs_key, DataTypes.COLOR );
 				return Color.Black;
 			}

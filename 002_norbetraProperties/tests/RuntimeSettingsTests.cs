@@ -67,14 +67,22 @@ namespace norbetra.Properties.Tests {
 
 			[UserScopedSetting, DefaultSettingValue( "default file" )]
 			public string file { get { return (string)this["file"]; } set { this["file"] = value; } }
+
+			[UserScopedSetting, DefaultSettingValue( "0" )]
+			public int count { get { return (int)this["count"]; } set { this["count"] = value; } }
+
+			[UserScopedSetting, DefaultSettingValue( "Black" )]
+			public Color colour { get { return (Color)this["colour"]; } set { this["colour"] = value; } }
 		}
 
 		[Fact]
 		public void assignSettings_overwrites_only_the_settings_named_in_the_file() {
 			TestSettings wo_settings = new TestSettings();
-			load( "name", "from profile", "other", "unused" ).assignSettings( wo_settings );
+			load( "name", "from profile", "other", "unused", "count", "42", "colour", "Red" ).assignSettings( wo_settings );
 			Assert.Equal( "from profile", wo_settings.name );
 			Assert.Equal( "default file", wo_settings.file );
+			Assert.Equal( 42, wo_settings.count );
+			Assert.Equal( Color.Red, wo_settings.colour );
 		}
 	}
 }
