@@ -15,7 +15,7 @@ namespace norbetra.Properties {
 		public RuntimeSettings(string vs_xmlFile) {
 			mo_dataSet = new DataSet();
 			mo_dataSet.ReadXml( vs_xmlFile );
-			mo_dataSet.Tables[0].PrimaryKey = new DataColumn[] { mo_dataSet.Tables[0].Columns["Key"]};
+			mo_dataSet.Tables[0].PrimaryKey = new DataColumn[] { mo_dataSet.Tables[0].Columns[ColumnNames.KEY]};
 		}
 
 		/// <summary>
@@ -131,7 +131,7 @@ namespace norbetra.Properties {
 			DataRow wo_row = mo_dataSet.Tables[0].Rows.Find( vs_key );
 			// This call throws, so the missing-row case never reaches the indexer below.
 			if( wo_row == null ) _throwException( "No data exists for: " + vs_key, vs_key, String.Empty );
-			return wo_row[ "Value" ];
+			return wo_row[ ColumnNames.VALUE ];
 		}
 
 		/// <summary>
